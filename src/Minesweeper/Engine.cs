@@ -133,10 +133,12 @@ namespace Minesweeper
             {
                 for (int j = 0; j < height_blocks; j++)
                 {
-                    //makes all playarea buttons clickable
+                    //makes all playarea buttons clickable, each with one listener
+                    tableLayoutPanel.GetControlFromPosition(i, j).MouseDown -= Engine_MouseDown;
                     tableLayoutPanel.GetControlFromPosition(i, j).MouseDown += Engine_MouseDown;
-                    //resets the design
-                    (tableLayoutPanel.GetControlFromPosition(i, j) as Button).Image = null;
+                    //resets the design, the marks and the mines shown
+                    (tableLayoutPanel.GetControlFromPosition(i, j) as Button).BackgroundImage = null;
+                    (tableLayoutPanel.GetControlFromPosition(i, j) as Button).Tag = null;
                     (tableLayoutPanel.GetControlFromPosition(i, j) as Button).BackColor = Color.LightGray;
                     (tableLayoutPanel.GetControlFromPosition(i, j) as Button).ForeColor = Color.Black;
                     //resets playarray and clean up textes
@@ -204,9 +206,9 @@ namespace Minesweeper
             //create buttons and paint them into the tablelayoutpanel
             for (int i = 0; i < height_blocks * width_blocks; i++)
             {
-                // Buttons are added without a position, so the panel fills them row by row, left
-                // to right. Engine_MouseDown relies on this order to turn a control index into a
-                // row and a column.
+                // Buttons are added row by row, left to right, each at its own cell, which Mono's
+                // GetControlFromPosition needs. Engine_MouseDown relies on this order to turn a
+                // control index into a row and a column.
                 Button b = new Button()
                 {   //make the button resize to fill the full space
                     Dock = DockStyle.Fill,
@@ -223,7 +225,7 @@ namespace Minesweeper
                 b.MouseDown += Engine_MouseDown;
 
                 //add button
-                tableLayoutPanel.Controls.Add(b);
+                tableLayoutPanel.Controls.Add(b, i % width_blocks, i / width_blocks);
             }
 
             //start counting
@@ -334,8 +336,8 @@ namespace Minesweeper
             }
             else
             {
-                //process only thos buttons which aren't mapped
-                if ((control as Button).Image != null)
+                //process only thos buttons which aren't marked
+                if ((control as Button).BackgroundImage != null)
                 {
                     return;
                 }
@@ -621,7 +623,7 @@ namespace Minesweeper
             //Playing field is ending with value 0 (true)
             //insert mines
             Random random = new Random();
-            for (int i = 1; i < mine;)
+            for (int i = 0; i < mine;)
             {
                 int b = random.Next(width_blocks);
                 int a = random.Next(height_blocks);
