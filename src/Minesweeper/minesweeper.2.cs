@@ -170,7 +170,8 @@ namespace CRT
             else
             {
                 ConsoleKeyInfo k = Console.ReadKey(true);
-                res = Convert.ToChar(k.KeyChar);
+                // Enter reads as '\r' everywhere; Mono on Linux gives its KeyChar as '\n'.
+                res = k.Key == ConsoleKey.Enter ? '\r' : Convert.ToChar(k.KeyChar);
                 if (k.KeyChar == 0)
                     CRT_implementation______.CRT_implementation______.nextkey = Convert.ToChar(k.Key);
             }

@@ -13,25 +13,29 @@ using Xunit;
 
 namespace Minesweeper.Tests
 {
-    /// <summary>Minesweeper.exe under mono, its standard input and output piped, in a folder of its own.</summary>
+    /// <summary>A console program as a user runs it, its standard input and output piped.</summary>
     sealed class ConsoleGame : IDisposable
     {
         readonly Process process;
         readonly StringBuilder output = new StringBuilder();
 
-        public ConsoleGame()
+        /// <summary>Minesweeper.exe under mono, in a folder of its own.</summary>
+        public ConsoleGame() : this("mono", "Minesweeper.exe", CopyOf("Minesweeper.exe")) { }
+
+        /// <summary>A program started in the folder, with a terminal's settings.</summary>
+        public ConsoleGame(string fileName, string arguments, string folder)
         {
-            string folder = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString());
-            Directory.CreateDirectory(folder);
-            File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Minesweeper.exe"), Path.Combine(folder, "Minesweeper.exe"));
             process = new Process();
-            process.StartInfo = new ProcessStartInfo("mono", "Minesweeper.exe")
+            process.StartInfo = new ProcessStartInfo(fileName, arguments)
             {
                 WorkingDirectory = folder,
                 UseShellExecute = false,
                 RedirectStandardInput = true,
-                RedirectStandardOutput = true
+                RedirectStandardOutput = true,
+                StandardOutputEncoding = Encoding.UTF8
             };
+            process.StartInfo.EnvironmentVariables["TERM"] = "xterm";
+            process.StartInfo.EnvironmentVariables["LANG"] = "C.UTF-8";
             process.Start();
             // Read by character: the prompts end without a line break.
             new Thread(() =>
@@ -42,7 +46,22 @@ namespace Minesweeper.Tests
             }) { IsBackground = true }.Start();
         }
 
+        static string CopyOf(string program)
+        {
+            string folder = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString());
+            Directory.CreateDirectory(folder);
+            File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, program), Path.Combine(folder, program));
+            return folder;
+        }
+
         public string Output { get { lock (output) return output.ToString(); } }
+
+        /// <summary>Types keys without a line end.</summary>
+        public void Type(string keys)
+        {
+            process.StandardInput.Write(keys);
+            process.StandardInput.Flush();
+        }
 
         public void Send(params string[] lines)
         {
