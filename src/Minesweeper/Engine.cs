@@ -336,7 +336,7 @@ namespace Minesweeper
             }
             else
             {
-                //process only thos buttons which aren't marked
+                //process only thos buttons which aren't mapped
                 if ((control as Button).BackgroundImage != null)
                 {
                     return;
