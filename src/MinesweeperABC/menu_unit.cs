@@ -41,6 +41,8 @@ namespace menu_unit_implementation______
     }
 }
 
+// Nothing in the program uses these two arrays, and no file gives their upper bound: four is
+// assumed.
 namespace minesweeper
 {
     public sealed partial class IntIndexArray
