@@ -101,11 +101,11 @@ namespace Minesweeper
       byte l;
       byte key;
       
-      // Splits the board into four quadrants by rounding the click position against half the board
-      // width; for a 16-wide board the half is 280 px, so x=300 gives k=1. The vertical half
+      // Splits the board into four quadrants by whole-number division of the click position by half
+      // the board width; for a 16-wide board the half is 280 px, so x=300 gives k=1. The vertical half
       // includes the 40 px top bar.
-      k = (byte)PABCSystem.PABCSystem.Round((double)x / PABCSystem.PABCSystem.Round(sizeX * Minesweeper.size_of_cell / 2.0));
-      l = (byte)PABCSystem.PABCSystem.Round((double)y / PABCSystem.PABCSystem.Round((sizeY * Minesweeper.size_of_cell + 40) / 2.0));
+      k = (byte)PABCSystem.PABCSystem.Round(x / PABCSystem.PABCSystem.Round(sizeX * Minesweeper.size_of_cell / 2.0));
+      l = (byte)PABCSystem.PABCSystem.Round(y / PABCSystem.PABCSystem.Round((sizeY * Minesweeper.size_of_cell + 40) / 2.0));
       key = 0;
       // Picks the redraw sweep from the nearest board edge, so repainting starts where the click
       // happened and moves away from it. Key 1 sweeps columns left to right, key 2 right to left,
