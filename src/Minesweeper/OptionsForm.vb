@@ -6,7 +6,7 @@ Public Class OptionsForm
             radInfinite.Checked = True
         ElseIf Minesweeper.intContinues > 0 Then
             radTimes.Checked = True
-            nudContinues.Value = Minesweeper.intContinues
+            nudContinues.Value = Minesweeper.intContinues - 1
         End If
 
         If Minesweeper.intButtonSize = 30 Then

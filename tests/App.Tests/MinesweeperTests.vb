@@ -112,6 +112,23 @@ Public NotInheritable Class MinesweeperTests
     End Sub
 
     <Fact>
+    Public Sub OptionsShowsTheContinuesChosenAndOkWithoutAChangeKeepsThem()
+        Dim form = Open(8, 8, 10)
+        Dim options As New OptionsForm
+        options.Show()
+        options.radTimes.Checked = True
+        options.nudContinues.Value = 2
+        options.btnOk.PerformClick()
+        For Each time In {1, 2}
+            options = New OptionsForm
+            options.Show()
+            Assert.Equal(2D, options.nudContinues.Value)
+            options.btnOk.PerformClick()
+        Next
+        Assert.Equal(3, form.intContinues)
+    End Sub
+
+    <Fact>
     Public Sub AWinSaysSoAndABetterTimeOnAPresetBoardTakesAName()
         File.WriteAllLines("minesweeperData.txt", {"0,00/00/0000,Anonymous", "4,01/01/2020,Bo", "0,00/00/0000,Anonymous"})
         Dim form = Open(8, 8, 10)
