@@ -41,11 +41,11 @@ namespace Minesweeper
         /// </summary>
         int[,] playarray;
         /// <summary>
-        /// Set when Prepare starts the timer, so the measured time also counts any wait before the
+        /// Set when Prepare or Reset starts the timer, so the measured time also counts any wait before the
         /// first click.
         /// </summary>
         DateTime start;
-        Timer timer;
+        internal Timer timer;
         Label time;
 
 
@@ -127,6 +127,7 @@ namespace Minesweeper
         /// </summary>
         public void Reset()
         {
+            if (playarray == null) return;
             // i walks columns and j walks rows, matching GetControlFromPosition(column, row) and
             // playarray[column, row].
             for (int i = 0; i < width_blocks; i++)
@@ -156,6 +157,10 @@ namespace Minesweeper
 
             //enable the playfield again
             tableLayoutPanel.Enabled = true;
+            //start counting again
+            time.Text = "0";
+            start = DateTime.Now;
+            timer.Start();
         }
 
         /// <summary>
@@ -308,10 +313,11 @@ namespace Minesweeper
                 }
 
             }
-            else if (e.Button == MouseButtons.Middle)
+            else if (e.Button == MouseButtons.Middle && playarray != null)
             {
                 // Runs Check on each neighbour of the clicked cell.
                 Search(column, row);
+                CheckWin();
             }
 
 
@@ -664,7 +670,7 @@ namespace Minesweeper
 
             //earn
             tableLayoutPanel.Enabled = false;
-            // The time counts from Prepare and keeps fractions, so it can differ from the whole
+            // The time counts from Prepare or Reset and keeps fractions, so it can differ from the whole
             // seconds shown in the label.
             timer.Stop();
             //calculate duration

@@ -183,6 +183,7 @@ namespace Minesweeper
             // at its current size.
             playarea.Controls.Clear();
             Controls.Add(playarea);
+            engine.timer.Stop();
             
             //checks what kind of playarea should creat
             if (difficulty != 0)

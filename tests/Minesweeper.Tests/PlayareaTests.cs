@@ -132,6 +132,15 @@ namespace Minesweeper.Tests
         }
 
         [Fact]
+        public void AMiddleClickThatOpensTheLastFreeCellsWins()
+        {
+            Open(8, 8, 1);
+            Mines((c, r) => c == 0 && r == 0);
+            Assert.StartsWith("time: ", Click(Cell(7, 7), MouseButtons.Middle));
+            Assert.False(Table.Enabled);
+        }
+
+        [Fact]
         public void AWinShowsTheTimeAndKeepsTheBestTimeOfEachPresetLevel()
         {
             string before = Directory.GetCurrentDirectory();
@@ -190,6 +199,31 @@ namespace Minesweeper.Tests
         }
 
         [Fact]
+        public void RestartAndAMiddleClickBeforeTheFirstLeftClickDoNothing()
+        {
+            Open(1);
+            form.Get<ToolStripMenuItem>("restartToolStripMenuItem").PerformClick();
+            Click(Cell(3, 3), MouseButtons.Middle);
+            Assert.Null(Engine.Get<int[,]>("playarray"));
+            Assert.True(Table.Enabled);
+        }
+
+        [Fact]
+        public void RestartAfterALossStartsTheClockAgain()
+        {
+            Open(1);
+            Mines(Wall);
+            Label time = form.Get<Label>("label1");
+            time.Text = "60";
+            Engine.Set("start", DateTime.Now.AddMinutes(-1));
+            Click(Cell(4, 4), MouseButtons.Left);
+            form.Get<ToolStripMenuItem>("restartToolStripMenuItem").PerformClick();
+            Assert.Equal("0", time.Text);
+            Assert.True(Engine.Get<Timer>("timer").Enabled);
+            Assert.InRange((DateTime.Now - Engine.Get<DateTime>("start")).TotalSeconds, 0, 5);
+        }
+
+        [Fact]
         public void NewGameBuildsANewEngineOfTheSameBoardAndMenueCloses()
         {
             Open(12, 9, 20);
@@ -203,6 +237,16 @@ namespace Minesweeper.Tests
             Assert.Single(form.Get<Panel>("playarea").Controls.Cast<Control>());
             form.Get<ToolStripMenuItem>("menueToolStripMenuItem").PerformClick();
             Assert.True(form.IsDisposed);
+        }
+
+        [Fact]
+        public void NewGameStopsTheOldGamesClock()
+        {
+            Open(1);
+            Timer old = Engine.Get<Timer>("timer");
+            form.Get<ToolStripMenuItem>("newGameToolStripMenuItem").PerformClick();
+            Assert.False(old.Enabled);
+            Assert.True(Engine.Get<Timer>("timer").Enabled);
         }
 
         [Fact]
