@@ -181,6 +181,7 @@ namespace Minesweeper
             playarea.Visible = false;
             // Removes the old board's buttons. Prepare then builds a fresh table in the same panel
             // at its current size.
+            for (int i = playarea.Controls.Count - 1; i >= 0; i--) playarea.Controls[i].Dispose();
             playarea.Controls.Clear();
             Controls.Add(playarea);
             engine.timer.Stop();
