@@ -112,7 +112,7 @@ Public Class Minesweeper
             If btn.Text = "" Then btn.BackgroundImage = imgUnopened : intFlagsCount += 1 Else btn.BackgroundImage = My.Resources.flag : intFlagsCount -= 1
             UpdateFlags()
         Else
-            If btn.Text IsNot " " Then
+            If btn.Text <> " " Then
                 ' The timer starts on the first left click. intTotalTime begins at 1, so a win
                 ' before the first tick records a time of 1.
                 If tmrTimer.Enabled = False Then tmrTimer.Interval = 1000 : tmrTimer.Start()
@@ -318,6 +318,7 @@ Public Class Minesweeper
         ' Reuse is keyed on the button count alone, so changing dimensions without changing their
         ' product, or changing intButtonSize, needs blnForceUpdate.
         If intCurrentBtns <> intGameSizeX * intGameSizeY Or blnForceUpdate Then
+            For i = pnlGame.Controls.Count - 1 To 0 Step -1 : pnlGame.Controls(i).Dispose() : Next
             pnlGame.Controls.Clear()
             For row = 0 To intGameSizeY - 1
                 For col = 0 To intGameSizeX - 1
@@ -367,9 +368,10 @@ Public Class Minesweeper
     Private Sub UpdateFlags()
         Dim intFlags() As Char
         ' There are three digit slots, with the left ones zero-filled: 7 shows 0,0,7 and 42 shows
-        ' 0,4,2. A count of 1000 or more shows 999.
-        If intFlagsCount < 1000 Then
-            intFlags = intFlagsCount.ToString.ToCharArray
+        ' 0,4,2. A count of 1000 or more shows 999. A negative count shows its digits after the
+        ' minus, so -7 shows -,0,7, and below -99 it shows -99.
+        If intFlagsCount < 1000 And intFlagsCount >= -99 Then
+            intFlags = Math.Abs(intFlagsCount).ToString.ToCharArray
         ElseIf intFlagsCount < -99 Then
             intFlags = {"9"c, "9"c}
         Else
@@ -420,21 +422,21 @@ Public Class Minesweeper
         intGameSizeY = 8
         intGameSizeX = 8
         intMineCount = 10
-        InitGame(False)
+        InitGame(True)
     End Sub
 
     Private Sub mnuFileIntermediate_Click(sender As Object, e As EventArgs) Handles mnuFileIntermediate.Click
         intGameSizeY = 16
         intGameSizeX = 16
         intMineCount = 40
-        InitGame(False)
+        InitGame(True)
     End Sub
 
     Private Sub mnuFileExpert_Click(sender As Object, e As EventArgs) Handles mnuFileExpert.Click
         intGameSizeY = 16
         intGameSizeX = 30
         intMineCount = 99
-        InitGame(False)
+        InitGame(True)
     End Sub
 
     Private Sub mnuFileHighscores_Click(sender As Object, e As EventArgs) Handles mnuFileHighscores.Click

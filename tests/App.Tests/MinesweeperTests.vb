@@ -81,7 +81,7 @@ Public NotInheritable Class MinesweeperTests
             Click(Cell(form, 1, column), MouseButtons.Right)
             Click(Cell(form, 2, column), MouseButtons.Right)
         Next
-        Assert.Equal({"minus", Nothing, "_6"}, Flags(form))
+        Assert.Equal({"minus", "_0", "_6"}, Flags(form))
     End Sub
 
     <Fact>
@@ -169,7 +169,8 @@ Public NotInheritable Class MinesweeperTests
     <InlineData("mnuFileIntermediate", 16, 16, 40, 341)>
     <InlineData("mnuFileExpert", 30, 16, 99, 607)>
     Public Sub TheFileMenuSetsTheLevels(item As String, columns As Integer, rows As Integer, mines As Integer, width As Integer)
-        Dim form = Open(9, 9, 12)
+        ' 32 by 8 has as many cells as Intermediate, but another shape.
+        Dim form = Open(32, 8, 12)
         CType(form.GetType().GetProperty(item, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form), ToolStripMenuItem).PerformClick()
         Assert.Equal({columns, rows, mines}, {form.intGameSizeX, form.intGameSizeY, form.intMineCount})
         Assert.Equal(columns * rows, form.pnlGame.Controls.Count)
