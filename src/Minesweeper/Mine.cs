@@ -152,9 +152,9 @@ namespace Minesweeper
         }
         public void printMatrix()
         {
-            // CountOpen counts unflagged closed mines plus any opened mine. A win needs it to be
-            // zero, so every mine must be flagged and none opened. Opening all safe cells alone
-            // does not win.
+            // CountOpen counts unflagged closed mines, flags on safe cells and any opened mine. A
+            // win needs it to be zero, so every mine and nothing else must be flagged and no mine
+            // opened. Opening all safe cells alone does not win.
             int CountOpen=0 ;
             Console.BackgroundColor = ConsoleColor.DarkGray;
             Console.Write("   ");
@@ -207,6 +207,8 @@ namespace Minesweeper
                         if (Feild[i, j] < 0)
                         {
                             Console.Write("X | ");//flag
+                            if (Feild[i, j] != -1)
+                                CountOpen++;//flag on a safe cell
                         }
                         else
                         {
@@ -300,11 +302,11 @@ namespace Minesweeper
         {
             int xtemp = x;
             int ytemp = y;
-            // Subtracting 10 pushes a closed cell (0–9) below zero, which is how a flag is stored.
-            // Opened cells cannot be flagged.
+            // Subtracting 10 pushes a closed cell (0–9) below zero, which is how a flag is stored;
+            // marking a flag again adds the 10 back. Opened cells cannot be flagged.
             if (Feild[xtemp, ytemp] <= 9)
             {
-                Feild[xtemp, ytemp] -= 10;
+                Feild[xtemp, ytemp] += Feild[xtemp, ytemp] < 0 ? 10 : -10;
             }
 
         }

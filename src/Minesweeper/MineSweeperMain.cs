@@ -61,8 +61,8 @@ namespace Minesweeper
             else
             {
                 // A restart starts a fresh process so the static game state begins anew. It relies
-                // on the executable being found under the name Minesweeper.exe.
-                Process.Start("Minesweeper.exe");
+                // on the executable Minesweeper.exe in the program's own folder.
+                Process.Start(System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Minesweeper.exe"));
                 Environment.Exit(0);
             }
         }

@@ -101,7 +101,7 @@ namespace Minesweeper
                     while (!isCorrectFormat)
                     {
                         numberOfMines = Console.ReadLine();
-                        isCorrectFormat = int.TryParse(numberOfMines, out minesConverted);
+                        isCorrectFormat = int.TryParse(numberOfMines, out minesConverted) && minesConverted >= 1;
                     }
                 }
                 Mine.bombs = minesConverted;

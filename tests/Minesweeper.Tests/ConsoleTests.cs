@@ -231,6 +231,19 @@ namespace Minesweeper.Tests
         }
 
         [Fact]
+        public void AWinNeedsAFlagOnEveryMineAndOnNothingElse()
+        {
+            var board = Board(new[,] { { -1, -9 }, { 1, 11 } });
+            Mine.GameOver = false;
+            board.printMatrix();
+            Assert.False(Mine.GameOver);
+            board.Open(0, 1);
+            board.printMatrix();
+            Assert.True(Mine.GameOver);
+            Mine.GameOver = false;
+        }
+
+        [Fact]
         public void ReciveComandChecksTheRangeOfBothNumbers()
         {
             Mine.demensions = 5;
