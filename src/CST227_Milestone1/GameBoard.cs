@@ -156,9 +156,9 @@ namespace CST227_Milestone1
             // field, so both must match for the grid to line up.
             for (int i = 0; i < BoardSize; i++)
             {
-                // Numbers up to 10 are one digit after the +1, so they get an extra leading space
+                // Numbers up to 9 are one digit after the +1, so they get an extra leading space
                 // to keep each column six characters wide.
-                if (i < 10)
+                if (i < 9)
                 {
                     Console.Write("   " + (i + 1) + "  ");
                 }

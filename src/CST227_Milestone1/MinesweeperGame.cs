@@ -41,7 +41,7 @@ namespace CST227_Milestone1
             {
                 // Two-digit column numbers lose one leading space so every header slot stays six
                 // characters wide.
-                if (i < 10) //Building header
+                if (i < 9) //Building header
                 {
                     Console.Write("   " + (i + 1) + "  ");
                 }
@@ -220,6 +220,11 @@ namespace CST227_Milestone1
                     {
                         Console.WriteLine("You entered an out of bounds coordinate.");
                     }
+                }
+                catch (ArgumentNullException)
+                {
+                    // The input has ended, so there is nothing left to ask.
+                    return;
                 }
                 catch
                 {
