@@ -350,6 +350,7 @@ namespace Minesweeper
             foreach (Button button in playfieldNo)
             {
                 this.Controls.Remove(button);
+                button.Dispose();
             }
 
            
