@@ -1,4 +1,4 @@
-// The other halves of the classes in minesweeper.2.cs: the menu unit's markers and logo lines,
+// The other halves of the classes in MinesweeperUnits.cs: the menu unit's markers and logo lines,
 // and the arrays' storage.
 
 namespace menu_unit
