@@ -1,15 +1,5 @@
 using System;
 using System.Reflection;
-using System.Diagnostics.CodeAnalysis;
-using System.Runtime.CompilerServices;
-using PABCSystem;
-using System.Collections.Concurrent;
-using System.Collections.Generic;
-using System.Collections;
-using System.Numerics;
-using System.Runtime;
-using System.Runtime.InteropServices;
-using PABCExtensions;
 
 namespace minesweeper
 {
@@ -92,9 +82,7 @@ namespace __RunMode_implementation______
                     Console.Title = PABCSystem.PABCSystem.ExtractFileName(PABCSystem.PABCSystem.GetEXEFileName());
                 // The condition above guarantees at least one argument, so Length - 1 is never
                 // negative. With the marker alone, the new array is empty.
-                var _arr_ = new string[PABCSystem.PABCSystem._CommandLineArgs.Length - 1];
-for(int __i = 0; __i < PABCSystem.PABCSystem._CommandLineArgs.Length - 1; ++__i) _arr_[__i] = "";
-				String[] newargs=_arr_;
+                String[] newargs = new string[PABCSystem.PABCSystem._CommandLineArgs.Length - 1];
                 // Shifts each argument one place left, from index i to i - 1.
                 for (int i=1; i<=PABCSystem.PABCSystem._CommandLineArgs.Length-1; i++)
                     newargs[i-1]=PABCSystem.PABCSystem._CommandLineArgs[i];
@@ -171,7 +159,7 @@ namespace CRT
             {
                 ConsoleKeyInfo k = Console.ReadKey(true);
                 // Enter reads as '\r' everywhere; Mono on Linux gives its KeyChar as '\n'.
-                res = k.Key == ConsoleKey.Enter ? '\r' : Convert.ToChar(k.KeyChar);
+                res = k.Key == ConsoleKey.Enter ? '\r' : k.KeyChar;
                 if (k.KeyChar == 0)
                     CRT_implementation______.CRT_implementation______.nextkey = Convert.ToChar(k.Key);
             }
@@ -205,56 +193,39 @@ namespace CRT_implementation______
         /// </summary>
         public static System.ConsoleColor IntToConsoleColor(int c)
         {
-            int c_ = c;
-            switch (c_ - 0)
+            switch (c)
             {
                 case 0:
-                    // System.ConsoleColor.Black
                     return System.ConsoleColor.Black;
                 case 1:
-                    // System.ConsoleColor.DarkBlue
                     return System.ConsoleColor.DarkBlue;
                 case 2:
-                    // System.ConsoleColor.DarkGreen
                     return System.ConsoleColor.DarkGreen;
                 case 3:
-                    // System.ConsoleColor.DarkCyan
                     return System.ConsoleColor.DarkCyan;
                 case 4:
-                    // System.ConsoleColor.DarkRed
                     return System.ConsoleColor.DarkRed;
                 case 5:
-                    // System.ConsoleColor.DarkMagenta
                     return System.ConsoleColor.DarkMagenta;
                 case 6:
-                    // System.ConsoleColor.DarkYellow
                     return System.ConsoleColor.DarkYellow;
                 case 7:
-                    // System.ConsoleColor.Gray
                     return System.ConsoleColor.Gray;
                 case 8:
-                    // System.ConsoleColor.DarkGray
                     return System.ConsoleColor.DarkGray;
                 case 9:
-                    // System.ConsoleColor.Blue
                     return System.ConsoleColor.Blue;
                 case 10:
-                    // System.ConsoleColor.Green
                     return System.ConsoleColor.Green;
                 case 11:
-                    // System.ConsoleColor.Cyan
                     return System.ConsoleColor.Cyan;
                 case 12:
-                    // System.ConsoleColor.Red
                     return System.ConsoleColor.Red;
                 case 13:
-                    // System.ConsoleColor.Magenta
                     return System.ConsoleColor.Magenta;
                 case 14:
-                    // System.ConsoleColor.Yellow
                     return System.ConsoleColor.Yellow;
                 case 15:
-                    // System.ConsoleColor.White
                     return System.ConsoleColor.White;
             }
             throw new System.ArgumentOutOfRangeException("c");
@@ -321,27 +292,23 @@ namespace menu_unit
         /// </summary>
         public static void show_logo()
         {
-            menu_unit_implementation______.menu_unit_implementation______.LogoLines tmp = new menu_unit_implementation______.menu_unit_implementation______.LogoLines();
+            menu_unit_implementation______.menu_unit_implementation______.LogoLines logo = new menu_unit_implementation______.menu_unit_implementation______.LogoLines();
             int i, j;
             int x = 7;
             int y = 1;
-            tmp[1].NullBasedArray[0] = "        _              __                                   ";
-            tmp[2].NullBasedArray[0] = "  /\\/\\ (_)_ __   ___  / _\\_      _____  ___ _ __   ___ _ __ ";
-            tmp[3].NullBasedArray[0] = " /    \\| | \"_ \\ / _ \\ \\ \\\\ \\ /\\ / / _ \\/ _ \\ \"_ \\ / _ \\ \"__|";
-            tmp[4].NullBasedArray[0] = "/ /\\/\\ \\ | | | |  __/ _\\ \\\\ V  V /  __/  __/ |_) |  __/ |   ";
-            tmp[5].NullBasedArray[0] = "\\/    \\/_|_| |_|\\___| \\__/ \\_/\\_/ \\___|\\___| .__/ \\___|_|   ";
-            tmp[6].NullBasedArray[0] = "                                           |_|            ";
+            logo[1].NullBasedArray[0] = "        _              __                                   ";
+            logo[2].NullBasedArray[0] = "  /\\/\\ (_)_ __   ___  / _\\_      _____  ___ _ __   ___ _ __ ";
+            logo[3].NullBasedArray[0] = " /    \\| | \"_ \\ / _ \\ \\ \\\\ \\ /\\ / / _ \\/ _ \\ \"_ \\ / _ \\ \"__|";
+            logo[4].NullBasedArray[0] = "/ /\\/\\ \\ | | | |  __/ _\\ \\\\ V  V /  __/  __/ |_) |  __/ |   ";
+            logo[5].NullBasedArray[0] = "\\/    \\/_|_| |_|\\___| \\__/ \\_/\\_/ \\___|\\___| .__/ \\___|_|   ";
+            logo[6].NullBasedArray[0] = "                                           |_|            ";
             CRT.CRT.TextColor(15);
-            for(i=1;
-i <=6;
-i++)
+            for(i=1; i <=6; i++)
             {
-                for(j=1;
-j <= PABCSystem.PABCSystem.Length(tmp[i].NullBasedArray[0]);
-j++)
+                for(j=1; j <= PABCSystem.PABCSystem.Length(logo[i].NullBasedArray[0]); j++)
                 {
                     CRT.CRT.GotoXY(j + x, i + y);
-                    PABCSystem.PABCSystem.Write(tmp[i].NullBasedArray[0][j - 1]);
+                    PABCSystem.PABCSystem.Write(logo[i].NullBasedArray[0][j - 1]);
                 }
             }
         }
@@ -391,28 +358,12 @@ j++)
             PrintAt(" ", 15, 28, 15);
             PrintAt(" ", 15, 28, 17);
             PrintAt(" ", 15, 28, 19);
-            int k_ = k;
-            switch (k_)
+            switch (k)
             {
                 case 's':
                 {
                     // Down-WASD-Key
                     if (cursor_position != 4) cursor_position++;
-                }
-                break;
-                case 't':
-                {
-                    // Not used
-                }
-                break;
-                case 'u':
-                {
-                    // Not used
-                }
-                break;
-                case 'v':
-                {
-                    // Not used
                 }
                 break;
                 case 'w':
