@@ -20,7 +20,7 @@ namespace Minesweeper
       this.opened = opened;
       this.neig = neig;
     }
-    public void cx()
+    public void Clear()
     {
       this.image = null;
       this.mine = false;
@@ -249,14 +249,12 @@ namespace Minesweeper
     }
     public static bool Lose()
     {
-      bool allok;
       bool ret;
       
-      allok = true;
       ret = false;
       for (int i = 0; i < sizeX; i++)
       for (int j = 0; j < sizeY; j++)
-      if (field[i, j].mine & allok & field[i, j].opened)
+      if (field[i, j].mine & field[i, j].opened)
       {
         ret = true;
         field[i, j].image.ChangePicture(exploded);
@@ -553,7 +551,7 @@ namespace Minesweeper
       
       for (int i = 0; i < sizeX; i++)
       for (int j = 0; j < sizeY; j++)
-      nf[i, j].cx();
+      nf[i, j].Clear();
       
       field = (cell[,])PABCSystem.PABCSystem.CopyWithSize(field, nf);
       
@@ -578,7 +576,7 @@ namespace Minesweeper
       
       for (int i = 0; i < sizeX; i++)
       for (int j = 0; j < sizeY; j++)
-      nf[i, j].cx();
+      nf[i, j].Clear();
       
       field = (cell[,])PABCSystem.PABCSystem.CopyWithSize(field, nf);
       GraphABC.GraphABC.SetWindowSize(sizeX * Minesweeper.size_of_cell, sizeY * Minesweeper.size_of_cell + 60);
@@ -723,9 +721,6 @@ namespace Minesweeper
     }
     public static void FinalScreen(bool win)
     {
-      bool allok;
-      
-      allok = true;
       objTimer.Stop();
       if (!win)
       {
@@ -736,7 +731,7 @@ namespace Minesweeper
         {
           // A loss shows a tick on correctly flagged mines, a wrong mark on flags without a mine,
           // and reveals any unflagged mines that are still closed.
-          if (field[i, j].mine && (allok & field[i, j].flag) && !field[i, j].opened)
+          if (field[i, j].mine && field[i, j].flag && !field[i, j].opened)
             field[i, j].image.ChangePicture(tick);
           else
           if (field[i, j].flag & !field[i, j].mine & !field[i, j].opened)
@@ -759,7 +754,6 @@ namespace Minesweeper
     }
     public static void MouseClick(int x, int y, int mb)
     {
-      bool allok;
       byte ti;
       byte tj;
       sbyte i;
@@ -767,7 +761,6 @@ namespace Minesweeper
       byte cellX;
       byte cellY;
       
-      allok = true;
       // Clicks are handled only inside the board area below the 40 px header. Cell indices come
       // from dividing the pixel position by 35.
       if (!gameover & y >= 40 & y < sizeY * Minesweeper.size_of_cell + 40)
@@ -819,7 +812,7 @@ namespace Minesweeper
                 for (j = -1; j <= 1; j++)
                 {
                   tj = (byte)(cellY + j);
-                  if (ti >= 0 && ti < sizeX && tj >= 0 && tj < sizeY && !gameover && (allok & field[ti, tj].mine))
+                  if (ti >= 0 && ti < sizeX && tj >= 0 && tj < sizeY && !gameover && field[ti, tj].mine)
                   Open(ti, tj);
                   
                 }//for
@@ -855,7 +848,7 @@ namespace Minesweeper
             field[cellX, cellY].query = true;
           }
           else
-          if (!field[cellX, cellY].flag & (allok & field[cellX, cellY].query))
+          if (!field[cellX, cellY].flag & field[cellX, cellY].query)
             field[cellX, cellY].query = false;
           PABCSystem.PABCSystem.Str(CalculateFlags(), ref temp_str);
           FlagBox.Text = "Flags " + temp_str + "/" + mines_str;
