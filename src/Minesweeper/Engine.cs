@@ -631,14 +631,14 @@ namespace Minesweeper
             Random random = new Random();
             for (int i = 0; i < mine;)
             {
-                int b = random.Next(width_blocks);
-                int a = random.Next(height_blocks);
+                int randomColumn = random.Next(width_blocks);
+                int randomRow = random.Next(height_blocks);
                 // Random picks may repeat, or may hit the clicked cell, which is held at 2 for
                 // now. Only picks on cells that are still 0 count, so the loop retries until it is
                 // done.
-                if (playarray[b, a] == 0)
+                if (playarray[randomColumn, randomRow] == 0)
                 {
-                    playarray[b, a] = 1;
+                    playarray[randomColumn, randomRow] = 1;
                     i++;
                 }
             }
@@ -674,7 +674,7 @@ namespace Minesweeper
             // seconds shown in the label.
             timer.Stop();
             //calculate duration
-            double b = ((DateTime.Now - start).TotalSeconds);
+            double duration = (DateTime.Now - start).TotalSeconds;
 
 
 
@@ -682,8 +682,8 @@ namespace Minesweeper
             //checks wether the game was custom or not
             if (line != 0)
             {
-                // One line per preset level: level 1 is a[0] and level 3 is a[2].
-                List<String> a = new List<String>();
+                // One line per preset level: level 1 is bestTimes[0] and level 3 is bestTimes[2].
+                List<String> bestTimes = new List<String>();
                 //check if directories and files exist if not create them
                 if (Directory.Exists("C:\\temp") == false)
                 {
@@ -699,46 +699,46 @@ namespace Minesweeper
                 {
                     // Without a file, every level starts at 10000 seconds, so any win faster than
                     // that sets a best time.
-                    a.Add("" + 10000.0);
-                    a.Add("" + 10000.0);
-                    a.Add("" + 10000.0);
+                    bestTimes.Add("" + 10000.0);
+                    bestTimes.Add("" + 10000.0);
+                    bestTimes.Add("" + 10000.0);
                 }
                 else
                 {
                     //read file
                     StreamReader file = new StreamReader("C:\\temp\\minesweeper\\data.txt");
-                    // An existing file needs at least as many lines as the level number, or a[line
-                    // - 1] is out of range.
+                    // An existing file needs at least as many lines as the level number, or
+                    // bestTimes[line - 1] is out of range.
                     while (file.EndOfStream == false)
                     {
-                        a.Add(file.ReadLine());
+                        bestTimes.Add(file.ReadLine());
                     }
                     file.Dispose();
                 }
                 //check whether the time is a new highscore
-                if (Convert.ToDouble(a[line - 1]) > Convert.ToDouble(b))
+                if (Convert.ToDouble(bestTimes[line - 1]) > duration)
                 {
-                    a[line - 1] = "" + b;
+                    bestTimes[line - 1] = "" + duration;
                     // The whole file is rewritten, and the lines of the other levels stay
                     // unchanged.
                     StreamWriter sw = new StreamWriter("C:\\temp\\minesweeper\\data.txt");
-                    for (int i = 0; i < a.Count; i++)
+                    for (int i = 0; i < bestTimes.Count; i++)
                     {
-                        sw.WriteLine(a[i]);
+                        sw.WriteLine(bestTimes[i]);
                     }
                     sw.Dispose();
-                    MessageBox.Show("new highscoore\ntime: " + b + " sek", "new highscoore");
+                    MessageBox.Show("new highscoore\ntime: " + duration + " sek", "new highscoore");
                 }
                 else
                 {
-                    MessageBox.Show("time: " + b + " sek", "time");
+                    MessageBox.Show("time: " + duration + " sek", "time");
                 }
             }
             //if the game was custom
             else
             {
                 // Custom boards only show the time and never touch the file.
-                MessageBox.Show("time: " + b + " sek", "time");
+                MessageBox.Show("time: " + duration + " sek", "time");
             }
         }
 
