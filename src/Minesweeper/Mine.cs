@@ -300,13 +300,11 @@ namespace Minesweeper
         }
         public void Mark(int x, int y)
         {
-            int xtemp = x;
-            int ytemp = y;
             // Subtracting 10 pushes a closed cell (0–9) below zero, which is how a flag is stored;
             // marking a flag again adds the 10 back. Opened cells cannot be flagged.
-            if (Feild[xtemp, ytemp] <= 9)
+            if (Feild[x, y] <= 9)
             {
-                Feild[xtemp, ytemp] += Feild[xtemp, ytemp] < 0 ? 10 : -10;
+                Feild[x, y] += Feild[x, y] < 0 ? 10 : -10;
             }
 
         }

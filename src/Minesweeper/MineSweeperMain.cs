@@ -40,7 +40,7 @@ namespace Minesweeper
                     FirstField.printMatrixAdmin();
                     // This waits for Enter so the full board stays visible until the next
                     // Console.Clear.
-                    var safety = Console.ReadLine();
+                    Console.ReadLine();
                 }
             }
             Console.Clear();
