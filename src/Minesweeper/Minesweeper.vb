@@ -366,23 +366,23 @@ Public Class Minesweeper
     End Sub
 
     Private Sub UpdateFlags()
-        Dim intFlags() As Char
+        Dim arrFlagDigits() As Char
         ' There are three digit slots, with the left ones zero-filled: 7 shows 0,0,7 and 42 shows
         ' 0,4,2. A count of 1000 or more shows 999. A negative count shows its digits after the
         ' minus, so -7 shows -,0,7, and below -99 it shows -99.
         If intFlagsCount < 1000 And intFlagsCount >= -99 Then
-            intFlags = Math.Abs(intFlagsCount).ToString.ToCharArray
+            arrFlagDigits = Math.Abs(intFlagsCount).ToString.ToCharArray
         ElseIf intFlagsCount < -99 Then
-            intFlags = {"9"c, "9"c}
+            arrFlagDigits = {"9"c, "9"c}
         Else
-            intFlags = {"9"c, "9"c, "9"c}
+            arrFlagDigits = {"9"c, "9"c, "9"c}
         End If
 
         HM.ChangeImage(picFlags1, "_0")
         HM.ChangeImage(picFlags2, "_0")
-        If intFlags.Length > 2 Then HM.ChangeImage(picFlags1, "_" & intFlags(0))
-        If intFlags.Length > 1 Then HM.ChangeImage(picFlags2, "_" & intFlags(intFlags.Length - 2))
-        HM.ChangeImage(picFlags3, "_" & intFlags(intFlags.Length - 1))
+        If arrFlagDigits.Length > 2 Then HM.ChangeImage(picFlags1, "_" & arrFlagDigits(0))
+        If arrFlagDigits.Length > 1 Then HM.ChangeImage(picFlags2, "_" & arrFlagDigits(arrFlagDigits.Length - 2))
+        HM.ChangeImage(picFlags3, "_" & arrFlagDigits(arrFlagDigits.Length - 1))
         ' A negative count puts a minus sign in the leftmost slot.
         If intFlagsCount < 0 Then HM.ChangeImage(picFlags1, "minus")
     End Sub
@@ -390,13 +390,13 @@ Public Class Minesweeper
     Private Sub UpdateTimer()
         ' Counting stops at 1000, so the display never passes 999.
         If intTotalTime >= 1000 Then tmrTimer.Stop() : Exit Sub
-        Dim intTimers As Char() = intTotalTime.ToString.ToCharArray
+        Dim arrTimeDigits As Char() = intTotalTime.ToString.ToCharArray
 
         HM.ChangeImage(picTimer1, "_0")
         HM.ChangeImage(picTimer2, "_0")
-        If intTimers.Length > 2 Then HM.ChangeImage(picTimer1, "_" & intTimers(0))
-        If intTimers.Length > 1 Then HM.ChangeImage(picTimer2, "_" & intTimers(intTimers.Length - 2))
-        HM.ChangeImage(picTimer3, "_" & intTimers(intTimers.Length - 1))
+        If arrTimeDigits.Length > 2 Then HM.ChangeImage(picTimer1, "_" & arrTimeDigits(0))
+        If arrTimeDigits.Length > 1 Then HM.ChangeImage(picTimer2, "_" & arrTimeDigits(arrTimeDigits.Length - 2))
+        HM.ChangeImage(picTimer3, "_" & arrTimeDigits(arrTimeDigits.Length - 1))
     End Sub
 
     Private Sub tmrTimer_Tick(sender As Object, e As EventArgs) Handles tmrTimer.Tick

@@ -40,9 +40,9 @@ Public Class OptionsForm
         Minesweeper.intGameSizeY = nudHeight.Value
         Minesweeper.intGameSizeX = nudWidth.Value
         ' Caps mines at 90% of cells, rounded by CInt: 8x8 gives 57.6, so 58.
-        Dim decTotal As Integer = CInt(CDbl(nudHeight.Value * nudWidth.Value) * 0.9)
-        If decTotal < nudMines.Value Then
-            Minesweeper.intMineCount = decTotal
+        Dim intMaxMines As Integer = CInt(CDbl(nudHeight.Value * nudWidth.Value) * 0.9)
+        If intMaxMines < nudMines.Value Then
+            Minesweeper.intMineCount = intMaxMines
         Else
             Minesweeper.intMineCount = nudMines.Value
         End If
